@@ -172,7 +172,7 @@ Partial Class frmMain
         Me.colAssembly.AppearanceHeader.Font = New System.Drawing.Font("Times New Roman", 12.0!)
         Me.colAssembly.AppearanceHeader.Options.UseFont = True
         Me.colAssembly.Caption = "Assembly"
-        Me.colAssembly.FieldName = "Assembly"
+        Me.colAssembly.FieldName = "_Assembly"
         Me.colAssembly.Name = "colAssembly"
         Me.colAssembly.Visible = True
         Me.colAssembly.VisibleIndex = 5

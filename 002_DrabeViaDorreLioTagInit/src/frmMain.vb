@@ -57,7 +57,7 @@ Public Class frmMain
     Private m_hasBeenWritten As Boolean
     Private m_tagAlreadyFound As Boolean
     Private m_SuccessBeepPlayed As Boolean
-    Private m_RowDone As Dictionary(Of Integer, Boolean)
+    Private m_RowDone As New Dictionary(Of Integer, Boolean)
 
     Protected Enum RunModes
 
@@ -154,6 +154,7 @@ Public Class frmMain
 
             setRFIDReaderSerialNumber()
             InitRFIDReaderControl()
+            InitBarcode()
 
             ReadFromRfidEncoding = New System.Text.UTF8Encoding   'used to convert raw data back to a string
 
@@ -1485,7 +1486,7 @@ Public Class frmMain
 
     End Sub
     ''' <summary>
-    ''' The entered password is hashed with SHA-256 and compared to the configured value. Cancelled
+    ''' The entered password is hashed as frmOptions stores it and compared to the configured value. Cancelled
     ''' is set only when the dialog is not confirmed, so a wrong password returns False with
     ''' Cancelled False.
     ''' </summary>
@@ -1498,7 +1499,7 @@ Public Class frmMain
 
                 If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                    If Security.EncryptStringSHA256(frm.Password) = EncryptedValidPassword Then passwordMatches = True
+                    If RenleTro.Utility.Security.EncryptStringHMACSHA256AsBase64(frm.Password, "<HMAC_KEY>") = EncryptedValidPassword Then passwordMatches = True
 
                 Else
                     Cancelled = True
@@ -1514,11 +1515,12 @@ Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Only stops the timer. lblMessage keeps its text.
+    ''' Stops the timer and clears lblMessage.
     ''' </summary>
     Private Sub tmrClearMsg_Tick(sender As Object, e As EventArgs) Handles tmrClearMsg.Tick
         Try
             tmrClearMsg.Enabled = False
+            lblMessage.Text = String.Empty
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Warning, "{0} {1}", Me.Text, ex.Message & LEBRKR & ex.ToString)
         End Try
