@@ -18,6 +18,7 @@ Public Class CoreClientControl
     Public Event AuthenticationChanged As AuthenticationChangedDelegate
 
     Public Const RetryMilliseconds As Integer = 3000
+    Private Shared ReadOnly CloseTimeout As TimeSpan = TimeSpan.FromSeconds(1)
 
     Private ReadOnly m_EndPointName As String
     Private ReadOnly m_UserId As String
@@ -71,8 +72,9 @@ Public Class CoreClientControl
         If client Is Nothing Then Return
         Try
             If client.State = CommunicationState.Opened AndAlso m_AuthToken IsNot Nothing Then client.StationLogOff(m_AuthToken)
-            client.Close()
+            CType(client, ICommunicationObject).Close(CloseTimeout)
         Catch ex As Exception
+            ' A close that does not finish in time (Mono's net.tcp channel never does) ends in Abort.
             AppLogger.LogMsg(LogLevel.Warning, "CoreClientControl.Shutdown {0}", ex.Message)
             client.Abort()
         End Try

@@ -53,7 +53,11 @@ Module Program
         Threading.Thread.Sleep(500) ' let the one-way callbacks arrive
         client.StationLogOff(token)
         Console.WriteLine("StationLogOff: done")
-        client.Close()
+        Try
+            CType(client, ICommunicationObject).Close(TimeSpan.FromSeconds(1))
+        Catch ex As TimeoutException
+            client.Abort() ' Mono's net.tcp channel does not finish its close handshake
+        End Try
     End Sub
 
     Private Sub Show(operation As String, r As CoreMessage)

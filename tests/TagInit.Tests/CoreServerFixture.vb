@@ -1,0 +1,37 @@
+Imports System.ServiceModel
+
+''' <summary>
+''' Hosts the Core service stand-in on the localhost address of the test's "CoreTcp" client
+''' endpoint (the one TagInit's configuration names).
+''' </summary>
+Public Class CoreServerFixture
+    Implements IDisposable
+
+    Public ReadOnly Address As String
+    Public ReadOnly Host As ServiceHost
+
+    Public Sub New()
+        Address = New CoreClient(New InstanceContext(New CoreCallbackHandler), "CoreTcp").Endpoint.Address.ToString
+        Host = CoreServer.Program.Host(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CoreData.txt"), Address)
+    End Sub
+
+    Public ReadOnly Property Service As CoreServer.CoreService
+        Get
+            Return CType(Host.SingletonInstance, CoreServer.CoreService)
+        End Get
+    End Property
+
+    ''' <summary>Waits until the condition holds, for at most the given time.</summary>
+    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional milliseconds As Integer = 10000) As Boolean
+        Dim until = Date.Now.AddMilliseconds(milliseconds)
+        Do
+            If condition() Then Return True
+            Threading.Thread.Sleep(50)
+        Loop While Date.Now < until
+        Return condition()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.Abort()
+    End Sub
+End Class
