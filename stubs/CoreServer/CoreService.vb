@@ -79,6 +79,13 @@ Public Class CoreService
         End SyncLock
     End Function
 
+    ''' <summary>The names of the stations now logged on.</summary>
+    Public Function ConnectedStations() As List(Of String)
+        SyncLock m_Lock
+            Return m_Sessions.Values.Select(Function(s) s.Station.Name).ToList
+        End SyncLock
+    End Function
+
     Private Function Find(token As String) As Session
         If token Is Nothing Then Return Nothing
         Dim s As Session = Nothing

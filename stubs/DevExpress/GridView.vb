@@ -190,13 +190,15 @@ Namespace Global.DevExpress.XtraGrid.Views.Grid
             If m_Control Is Nothing Then Return New Integer() {}
             Dim grid = m_Control.Grid
             Dim selected = grid.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Index).OrderBy(Function(i) i).ToArray
-            If selected.Length = 0 AndAlso grid.CurrentRow IsNot Nothing Then selected = {grid.CurrentRow.Index}
+            If selected.Length = 0 AndAlso FocusedRowHandle >= 0 Then selected = {FocusedRowHandle}
             Return selected
         End Function
 
+        ''' <summary>The row with the focus; the first row while the grid has rows and none has it.</summary>
         Public Property FocusedRowHandle As Integer
             Get
-                If m_Control Is Nothing OrElse m_Control.Grid.CurrentRow Is Nothing Then Return -1
+                If m_Control Is Nothing OrElse RowCount = 0 Then Return -1
+                If m_Control.Grid.CurrentRow Is Nothing Then Return 0
                 Return m_Control.Grid.CurrentRow.Index
             End Get
             Set(value As Integer)

@@ -1,23 +1,22 @@
 Imports System.ServiceModel
 
 ''' <summary>
-''' Hosts the Core service stand-in on the localhost address of the test's "CoreTcp" client
-''' endpoint (the one TagInit's configuration names).
+''' Hosts the Core service stand-in, once for all tests, on the localhost address of the test's
+''' "CoreTcp" client endpoint (the one TagInit's configuration names).
 ''' </summary>
 Public Class CoreServerFixture
-    Implements IDisposable
 
-    Public ReadOnly Address As String
-    Public ReadOnly Host As ServiceHost
+    Private Shared ReadOnly s_Host As New Lazy(Of ServiceHost)(Function() CoreServer.Program.Host(
+        Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CoreData.txt"),
+        New CoreClient(New InstanceContext(New CoreCallbackHandler), "CoreTcp").Endpoint.Address.ToString))
 
     Public Sub New()
-        Address = New CoreClient(New InstanceContext(New CoreCallbackHandler), "CoreTcp").Endpoint.Address.ToString
-        Host = CoreServer.Program.Host(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CoreData.txt"), Address)
+        s_Host.Value.ToString()
     End Sub
 
     Public ReadOnly Property Service As CoreServer.CoreService
         Get
-            Return CType(Host.SingletonInstance, CoreServer.CoreService)
+            Return CType(s_Host.Value.SingletonInstance, CoreServer.CoreService)
         End Get
     End Property
 
@@ -30,8 +29,4 @@ Public Class CoreServerFixture
         Loop While Date.Now < until
         Return condition()
     End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Host.Abort()
-    End Sub
 End Class
