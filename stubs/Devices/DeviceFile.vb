@@ -52,7 +52,9 @@ Namespace Global.RenleTro.Devices
                        f(1).Trim.Equals(oldEpc, StringComparison.OrdinalIgnoreCase) Then
                         f(1) = newEpc
                         lines(i) = String.Join("|", f)
-                        File.WriteAllLines(FilePath, lines)
+                        ' Written beside it and swapped in, so a reader never sees half a file.
+                        File.WriteAllLines(FilePath & ".tmp", lines)
+                        File.Replace(FilePath & ".tmp", FilePath, Nothing)
                         Return True
                     End If
                 Next

@@ -53,8 +53,13 @@ Public Class StationFixture
         Return CType(s_Marshal.Invoke(f), T)
     End Function
 
-    ''' <summary>Starts the action on the UI thread without waiting (it may open a modal box).</summary>
+    ''' <summary>
+    ''' Starts a user's action on the UI thread without waiting (it may open a modal box). As a
+    ''' user's would, it comes a moment after the screen changed: frmMain pumps messages inside
+    ''' its mode changes, and an action taken in that instant would run nested in one.
+    ''' </summary>
     Public Shared Sub Post(a As Action)
+        Thread.Sleep(300)
         s_Marshal.BeginInvoke(a)
     End Sub
 
@@ -104,12 +109,18 @@ Public Class StationFixture
         If reader Then lines.Add("reader|TMR-0001|COM3|TM-ACT-0001")
         lines.AddRange(tags.Select(Function(t) "tag|" & t))
         lines.AddRange(m_Scans.Select(Function(s) "scan|" & s))
-        File.WriteAllLines(DeviceFile, lines)
+        Save(lines)
+    End Sub
+
+    ''' <summary>Swaps the whole file in at once, as the stand-in itself does.</summary>
+    Private Sub Save(lines As IEnumerable(Of String))
+        File.WriteAllLines(DeviceFile & ".new", lines)
+        If File.Exists(DeviceFile) Then File.Replace(DeviceFile & ".new", DeviceFile, Nothing) Else File.Move(DeviceFile & ".new", DeviceFile)
     End Sub
 
     Public Sub Scan(text As String)
         m_Scans.Add(text)
-        File.AppendAllText(DeviceFile, "scan|" & text & Environment.NewLine)
+        Save(File.ReadAllLines(DeviceFile).Concat({"scan|" & text}))
     End Sub
 
     Public Function TagsInField() As String()

@@ -132,7 +132,7 @@ Public Class StationJobTests
         Assert.True(StationFixture.WaitFor(Function()
                                                code = S.TagsInField().Single
                                                Return code <> StationFixture.BlankTag
-                                           End Function, 15000), S.Message())
+                                           End Function, 15000), S.Message() & "|" & String.Join(";", StationFixture.Call(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.Text & ":" & If(f.Controls("lblText") IsNot Nothing, f.Controls("lblText").Text, "")).ToArray)))
         Dim other As New DorreLio128(DorreLio128.FilterValues.FilterAll, 1, 1, 1, 10D, 0, 10D, 0, 42, "", 1, 1, "A", 1)
         S.Devices(other.GetFullData)
         Assert.True(S.WaitForMessage("FAILED - Tag Already Written to Cabinet or Re-Write"), S.Message())
