@@ -27,6 +27,7 @@ Public Class StationFixture
         Environment.SetEnvironmentVariable("TAGINIT_DEVICES", DeviceFile)
         If s_Marshal Is Nothing Then
             File.Delete(TagInitConfiguration.FileName)
+            App.Configuration.MessageTimeOut_Seconds = 2
             Dim ready As New ManualResetEvent(False)
             Dim ui As New Thread(Sub()
                                      s_Marshal = New Control

@@ -88,6 +88,8 @@ Public Class StationJobTests
         Assert.Contains(S.Service.Observations, Function(o) o.EPCData = code AndAlso o.TagType = "DorreLio128")
         Assert.True(StationFixture.WaitFor(Function() Rows() = 4 AndAlso Row(3).Component = first AndAlso
             StationFixture.Call(Function() CBool(S.Form.gvTags.GetRowCellValue(3, "col_RowDone")))), "the written row is not last and done")
+        ' The message goes after the configured time-out (2 s in these tests).
+        Assert.True(S.WaitForMessage("", 5000))
 
         ' Writing the done row again asks first; No leaves the station ready.
         StationFixture.Post(Sub() S.Form.gvTags.FocusedRowHandle = 3)
