@@ -76,16 +76,42 @@ Public Class CoreClientControl
         Catch ex As Exception
             ' A close that does not finish in time (Mono's net.tcp channel never does) ends in Abort.
             AppLogger.LogMsg(LogLevel.Warning, "CoreClientControl.Shutdown {0}", ex.Message)
+            AbortQuietly(client)
+        End Try
+    End Sub
+
+    ''' <summary>Aborts a client; one whose channel never opened throws from Abort, which is ignored.</summary>
+    Private Shared Sub AbortQuietly(client As CoreClient)
+        If client Is Nothing Then Return
+        Try
             client.Abort()
+        Catch ex As Exception
+            AppLogger.LogMsg(LogLevel.Verbose, "CoreClientControl abort: {0}", ex.Message)
         End Try
     End Sub
 
     Private Sub Work()
         Do While Not m_Stopping
             If m_Lost Then DropClient()
-            If m_Client Is Nothing Then Connect()
+            If m_Client Is Nothing Then Connect() Else Probe()
+            If m_Lost Then Continue Do
             m_Wake.WaitOne(RetryMilliseconds)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Asks the service its version, so a service that went away is noticed without waiting for
+    ''' the next call (Mono's channel raises no Faulted event when the other end goes).
+    ''' </summary>
+    Private Sub Probe()
+        Dim client = m_Client
+        If client Is Nothing OrElse m_Stopping Then Return
+        Try
+            client.GetVersion()
+        Catch ex As Exception When TypeOf ex Is CommunicationException OrElse TypeOf ex Is TimeoutException OrElse TypeOf ex Is ObjectDisposedException
+            AppLogger.LogMsg(LogLevel.Warning, "CoreClientControl lost {0}: {1}", m_EndPointName, ex.Message)
+            m_Lost = True
+        End Try
     End Sub
 
     Private Sub Connect()
@@ -97,7 +123,7 @@ Public Class CoreClientControl
             AddHandler client.InnerChannel.Closed, AddressOf Channel_Lost
             Dim response = client.AuthenticateStation(m_UserId)
             If m_Stopping Then
-                client.Abort()
+                AbortQuietly(client)
                 Return
             End If
             m_AuthToken = If(response.IsError, Nothing, response.AuthToken)
@@ -108,7 +134,7 @@ Public Class CoreClientControl
             RaiseEvent AuthenticationChanged(Me, response)
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Warning, "CoreClientControl could not connect to {0}: {1}", m_EndPointName, ex.Message)
-            If client IsNot Nothing Then client.Abort()
+            AbortQuietly(client)
         End Try
     End Sub
 
@@ -124,7 +150,7 @@ Public Class CoreClientControl
         m_AuthToken = Nothing
         m_Lost = False
         If client Is Nothing Then Return
-        client.Abort()
+        AbortQuietly(client)
         RaiseEvent ConnectionStatusChanged(Me, False)
     End Sub
 

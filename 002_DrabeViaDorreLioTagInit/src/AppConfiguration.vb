@@ -2,13 +2,11 @@ Imports System.IO
 Imports Westwind.Utilities.Configuration
 
 ''' <summary>
-''' The station's settings, kept in an XML file beside the program; Write saves them.
+''' The station's settings, kept in an XML file beside the program; Write saves them. Reading
+''' copies every field of the class, so it holds no constants.
 ''' </summary>
 Public Class TagInitConfiguration
     Inherits AppConfiguration
-
-    ''' <summary>The Options password of a new installation.</summary>
-    Public Const DefaultPassword As String = "admin"
 
     Public Property StationName As String = "Station 1"
     Public Property MessageTimeOut_Seconds As Integer = 7
@@ -21,7 +19,7 @@ Public Class TagInitConfiguration
     Public Property RFIDSens As Integer = -50
     Public Property StationValue As Integer = 1
     Public Property CoreEndPointName As String = "CoreTcp"
-    Public Property InstalledResourceCode As String = RenleTro.Utility.Security.EncryptStringHMACSHA256AsBase64(DefaultPassword, "<HMAC_KEY>")
+    Public Property InstalledResourceCode As String = RenleTro.Utility.Security.EncryptStringHMACSHA256AsBase64(App.DefaultPassword, "<HMAC_KEY>")
 
     Public Shared ReadOnly Property FileName As String
         Get
@@ -35,6 +33,9 @@ Public Class TagInitConfiguration
 End Class
 
 Public Class App
+    ''' <summary>The Options password of a new installation.</summary>
+    Public Const DefaultPassword As String = "admin"
+
     Private Shared s_Configuration As TagInitConfiguration
 
     Public Shared ReadOnly Property Configuration As TagInitConfiguration

@@ -174,12 +174,12 @@ Public Class StationJobTests
         Assert.Null(OpenOptions("wrong"))
         Assert.Equal("Not Authorized", StationFixture.AnswerMessageBox())
 
-        Dim options = OpenOptions(TagInitConfiguration.DefaultPassword)
+        Dim options = OpenOptions(App.DefaultPassword)
         Assert.NotNull(options)
         Try
             StationFixture.Post(Sub()
                                     options.btnSecurity.PerformClick()
-                                    options.txtCurrentPassword.Text = TagInitConfiguration.DefaultPassword
+                                    options.txtCurrentPassword.Text = App.DefaultPassword
                                     options.txtNewPassword1.Text = "s3cret"
                                     options.txtNewPassword2.Text = "s3cret"
                                     options.btnSetNewPassword.PerformClick()
@@ -187,7 +187,7 @@ Public Class StationJobTests
             Assert.True(StationFixture.WaitFor(Function() StationFixture.Call(Function() options.txtCurrentPassword.Text) = ""))
             CloseOptions(options, Function(o) o.btnCancel)
 
-            Assert.Null(OpenOptions(TagInitConfiguration.DefaultPassword))
+            Assert.Null(OpenOptions(App.DefaultPassword))
             Assert.Equal("Not Authorized", StationFixture.AnswerMessageBox())
             options = OpenOptions("s3cret")
             Assert.NotNull(options)
@@ -200,7 +200,7 @@ Public Class StationJobTests
 
     <Fact>
     Public Sub Options_RefusesBlankStationName_AndSavesAChange()
-        Dim options = OpenOptions(TagInitConfiguration.DefaultPassword)
+        Dim options = OpenOptions(App.DefaultPassword)
         Try
             StationFixture.Post(Sub()
                                     options.txtStationName.Text = "  "
