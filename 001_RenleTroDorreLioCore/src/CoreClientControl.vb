@@ -94,7 +94,6 @@ Public Class CoreClientControl
         Do While Not m_Stopping
             If m_Lost Then DropClient()
             If m_Client Is Nothing Then Connect() Else Probe()
-            If m_Lost Then Continue Do
             m_Wake.WaitOne(RetryMilliseconds)
         Loop
     End Sub
@@ -104,14 +103,7 @@ Public Class CoreClientControl
     ''' the next call (Mono's channel raises no Faulted event when the other end goes).
     ''' </summary>
     Private Sub Probe()
-        Dim client = m_Client
-        If client Is Nothing OrElse m_Stopping Then Return
-        Try
-            client.GetVersion()
-        Catch ex As Exception When TypeOf ex Is CommunicationException OrElse TypeOf ex Is TimeoutException OrElse TypeOf ex Is ObjectDisposedException
-            AppLogger.LogMsg(LogLevel.Warning, "CoreClientControl lost {0}: {1}", m_EndPointName, ex.Message)
-            m_Lost = True
-        End Try
+        TryCall("GetVersion", Function(c) c.GetVersion())
     End Sub
 
     Private Sub Connect()
@@ -150,12 +142,15 @@ Public Class CoreClientControl
         m_AuthToken = Nothing
         m_Lost = False
         If client Is Nothing Then Return
+        ' Our own abort closes the channel; that is no news of the next client's connection.
+        RemoveHandler client.InnerChannel.Faulted, AddressOf Channel_Lost
+        RemoveHandler client.InnerChannel.Closed, AddressOf Channel_Lost
         AbortQuietly(client)
         RaiseEvent ConnectionStatusChanged(Me, False)
     End Sub
 
     ''' <summary>Runs one call on the client; a failed call marks the connection lost.</summary>
-    Private Function TryCall(Of T As CoreMessage)(name As String, operation As Func(Of CoreClient, T)) As T
+    Private Function TryCall(Of T As Class)(name As String, operation As Func(Of CoreClient, T)) As T
         Dim client = m_Client
         If client Is Nothing Then Return Nothing
         Try
