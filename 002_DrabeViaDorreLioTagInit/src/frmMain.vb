@@ -334,7 +334,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Replaces any existing controller with a new instance and wires events to it. The old
-    ''' instance is shut down if running and released after a 500 ms pause.
+    ''' instance is unwired, shut down if running and released after a 500 ms pause.
     ''' </summary>
     Private Sub InitRFIDReaderControl()
 
@@ -342,6 +342,7 @@ Public Class frmMain
 
             'if we are already running
             If Not RFIDReaderControl Is Nothing Then
+                UnWireRFIDReaderEvents()
                 'shutdown or halt the controller
                 If RFIDReaderControl.IsRunning Then
                     RFIDReaderControl.Shutdown()

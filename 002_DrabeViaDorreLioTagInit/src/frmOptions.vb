@@ -46,7 +46,7 @@ Public Class frmOptions
                 'safe to assume operator still has access
                 App.Configuration.InstalledResourceCode = Utility.Security.EncryptStringHMACSHA256AsBase64(txtNewPassword1.Text, "<HMAC_KEY>")
                 ' The new password is written at once, so Cancel does not undo it.
-                App.Configuration.Write()
+                If Not App.Configuration.Write() Then Windows.Forms.BigMessageBox.Show("Unable to save the new password.", "Security", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtCurrentPassword.Text = Nothing
                 txtNewPassword1.Text = Nothing
                 txtNewPassword2.Text = Nothing
@@ -63,8 +63,7 @@ Public Class frmOptions
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles btnOK.Click
-        If IsDataValid() Then
-            Save()
+        If IsDataValid() AndAlso Save() Then
             DialogResult = DialogResult.OK
         End If
     End Sub
@@ -80,29 +79,25 @@ Public Class frmOptions
         showChildTabByControl(TryCast(Ctrl.Parent, TabPage), Nothing)
     End Sub
     Private Sub populateForm()
-        ' In view-only mode the fields keep their designer defaults and nothing is registered with
-        ' the validator.
-        If FOnlyViewing Then
-        Else
-            mValidator.AddNotBlank(txtStationName, App.Configuration.StationName)
-            ' Assigning a value outside the control's range throws ArgumentOutOfRangeException.
-            ' The ranges are: timeout 2–10, scan time 0.1–30, station 1–7, power 12–30,
-            ' sensitivity -70 to -20.
-            nudMsgTimeOut.Value = App.Configuration.MessageTimeOut_Seconds
-            nudRFIDScanTime.Value = App.Configuration.RFIDReadTime
+        ' View-only mode fills the fields too. IsDataValid never consults the validator there.
+        mValidator.AddNotBlank(txtStationName, App.Configuration.StationName)
+        ' Assigning a value outside the control's range throws ArgumentOutOfRangeException.
+        ' The ranges are: timeout 2–10, scan time 0.1–30, station 1–7, power 12–30,
+        ' sensitivity -70 to -20.
+        nudMsgTimeOut.Value = App.Configuration.MessageTimeOut_Seconds
+        nudRFIDScanTime.Value = App.Configuration.RFIDReadTime
 
-            mValidator.AddNotBlank(txtCoreEndPointName, App.Configuration.CoreEndPointName)
-            mValidator.AddNotBlank(txtSerNbr, App.Configuration.RFIDReaderSerialNbr)
+        mValidator.AddNotBlank(txtCoreEndPointName, App.Configuration.CoreEndPointName)
+        mValidator.AddNotBlank(txtSerNbr, App.Configuration.RFIDReaderSerialNbr)
 
-            txtCOMPort.Text = App.Configuration.RFIDCOMPort
-            cbEnableVerboseLogging.Checked = App.Configuration.VerboseLoggingEnabled
+        txtCOMPort.Text = App.Configuration.RFIDCOMPort
+        cbEnableVerboseLogging.Checked = App.Configuration.VerboseLoggingEnabled
 
-            txtSerNbr.Text = App.Configuration.RFIDReaderSerialNbr
+        txtSerNbr.Text = App.Configuration.RFIDReaderSerialNbr
 
-            nudStation.Value = App.Configuration.StationValue
-            nudPwr.Value = App.Configuration.RFIDPwr
-            nudSens.Value = App.Configuration.RFIDSens
-        End If
+        nudStation.Value = App.Configuration.StationValue
+        nudPwr.Value = App.Configuration.RFIDPwr
+        nudSens.Value = App.Configuration.RFIDSens
     End Sub
 
     Private Function IsDataValid() As Boolean
@@ -127,8 +122,9 @@ Public Class frmOptions
 
         Return True
     End Function
-    Private Sub Save()
-        If FOnlyViewing Then Exit Sub
+    ''' <summary>False, after showing why, when the settings could not be saved.</summary>
+    Private Function Save() As Boolean
+        If FOnlyViewing Then Return True
 
         Try
             App.Configuration.StationName = txtStationName.Text
@@ -147,12 +143,15 @@ Public Class frmOptions
             App.Configuration.RFIDPwr = nudPwr.Value
             App.Configuration.RFIDSens = nudSens.Value
 
-            App.Configuration.Write()
+            ' Write reports a file it cannot write by returning False.
+            If Not App.Configuration.Write() Then Throw New IO.IOException("The settings file " & TagInitConfiguration.FileName & " could not be written.")
         Catch ex As Exception
             Logger.AppLogger.LogMsg(Logger.LogLevel.Error, "Unable to save configuration changes.", ex.Message & vbCrLf & ex.ToString)
             Windows.Forms.BigMessageBox.Show("Unable to save configuration changes." & vbCrLf & vbCrLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
     Private Sub showChildTabByButton(ByVal btn As Button)
         If btn IsNot Nothing Then

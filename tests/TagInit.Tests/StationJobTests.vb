@@ -198,9 +198,15 @@ Public Class StationJobTests
         End Try
     End Sub
 
+    ''' <summary>The reader control frmMain holds now.</summary>
+    Private Function Reader() As RenleTro.RFID.ThingMagic.MXeControl
+        Return StationFixture.Call(Function() GetType(frmMain).GetField("RFIDReaderControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(S.Form))
+    End Function
+
     <Fact>
-    Public Sub Options_RefusesBlankStationName_AndSavesAChange()
+    Public Sub Options_RefusesBlankStationName_AndSavesAChange_AndAPowerChangeRebuildsTheReader()
         Dim options = OpenOptions(App.DefaultPassword)
+        Dim replaced = Reader()
         Try
             StationFixture.Post(Sub()
                                     options.txtStationName.Text = "  "
@@ -208,14 +214,38 @@ Public Class StationJobTests
                                 End Sub)
             Assert.Equal("Please enter a name for this station.", StationFixture.AnswerMessageBox())
             Assert.False(StationFixture.Call(Function() options.IsDisposed))
-            StationFixture.Post(Sub() options.txtStationName.Text = "Station 9")
+            StationFixture.Post(Sub()
+                                    options.txtStationName.Text = "Station 9"
+                                    options.nudPwr.Value = 26
+                                End Sub)
             CloseOptions(options, Function(o) o.btnOK)
             Assert.True(StationFixture.WaitFor(Function() StationFixture.Call(Function() S.Form.lblStationName.Text) = "Station 9"))
             Assert.Contains("<StationName>Station 9</StationName>", File.ReadAllText(TagInitConfiguration.FileName))
+            ' The replaced reader's events no longer reach the form.
+            Assert.NotSame(replaced, Reader())
+            Assert.All(GetType(RenleTro.RFID.ThingMagic.MXeControl).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                           Where(Function(f) GetType([Delegate]).IsAssignableFrom(f.FieldType)), Sub(f) Assert.Null(f.GetValue(replaced)))
+            Assert.True(S.WaitForMessage(Ready, 20000))
         Finally
             App.Configuration.StationName = "Station 1"
+            App.Configuration.RFIDPwr = 27D
             App.Configuration.Write()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Options_ViewOnly_ShowsTheSettings()
+        Dim options = StationFixture.Call(Function()
+                                              Dim o As New frmOptions(True)
+                                              o.Show()
+                                              Return o
+                                          End Function)
+        StationFixture.Call(Function()
+                                Assert.Equal(App.Configuration.StationName, options.txtStationName.Text)
+                                Assert.Equal(App.Configuration.RFIDPwr, options.nudPwr.Value)
+                                options.Close()
+                                Return True
+                            End Function)
     End Sub
 
     <Fact>
