@@ -1194,11 +1194,12 @@ Public Class frmMain
                 Next
 
                 ' m_RowDone is keyed by grid row index at load time. It is only filled here and
-                ' cleared on a new load or Clear.
+                ' cleared on a new load or Clear. A row already done gets its Done mark here too.
                 For i As Integer = 0 To gvTags.RowCount - 1
                     If Not m_RowDone.ContainsKey(i) Then
                         If CType(CType(gvTags.GetRow(i), DataRowView).Row, dsComponentMstr.ComponentsMstrRow).EncodingDone Then
                             m_RowDone.Add(i, True)
+                            gvTags.SetRowCellValue(i, "col_RowDone", True)
                         Else
                             m_RowDone.Add(i, False)
                         End If

@@ -57,6 +57,8 @@ Public Class StationJobTests
         ' Component 103 already has an asset record at the Core service.
         Assert.Equal({False, False, False, True}, loaded.Select(Function(r) r.EncodingDone))
         Assert.Equal(103, loaded(3).Component)
+        ' It shows as done, so writing it asks first.
+        Assert.True(StationFixture.Call(Function() CBool(S.Form.gvTags.GetRowCellValue(3, "col_RowDone"))), "the row done at load is not marked")
     End Sub
 
     <Fact>
