@@ -12,7 +12,7 @@ export TAGINIT_DEVICES="${TAGINIT_DEVICES:-$PWD/stubs/Devices/bin/Debug/net48/de
 core=$!
 trap 'kill $core 2>/dev/null || true' EXIT
 sleep 2
-cd 002_DrabeViaDorreLioTagInit/src/bin/Debug/net48
+cd src/DrabeVia.DorreLio.TagInit/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then
   mono DrabeVia.DorreLio.TagInit.exe
 else
