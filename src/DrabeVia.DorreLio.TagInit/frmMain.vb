@@ -184,7 +184,6 @@ Public Class frmMain
     ''' reload can run during teardown.
     ''' </summary>
     Private Sub frmMain_Closing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Dim st As New Stopwatch
         RemoveHandler CoreCallbackHandler.StationItemsEvent, AddressOf CoreCallbackHandler_StationItemsEvent
         ShutdownBarcodeEngine()
         ShutdownRFIDController()
@@ -373,7 +372,7 @@ Public Class frmMain
                 ' only when none was found. An unset (Nothing) string compares equal to
                 ' String.Empty in VB, so it also falls back to the COM port.
                 If m_RFIDReaderSerialNbr <> String.Empty Then RFIDReaderControl.SerialNumber = m_RFIDReaderSerialNbr Else RFIDReaderControl.ComPort = App.Configuration.RFIDCOMPort
-                RFIDReaderControl.TxPower = Convert.ToDouble(App.Configuration.RFIDPwr)
+                RFIDReaderControl.TxPower = App.Configuration.RFIDPwr
                 RFIDReaderControl.Antenna = Antennas.One
 
                 RFIDReaderControl.Start()
@@ -470,7 +469,6 @@ Public Class frmMain
                     m_reconnectRFIDFlag = True
                     m_RFIDReaderSerialNbr = App.Configuration.RFIDReaderSerialNbr
                     RFIDReaderControl.SerialNumber = App.Configuration.RFIDReaderSerialNbr
-                    Dim myKey As String = RFIDReaderControl.ActivationKey
                     ' The core client is created only after the reader reports connected, using
                     ' the reader's ActivationKey as the user id. Each reconnect recreates the core
                     ' client, and InitializeCoreClient shuts any existing one down first.
@@ -1376,7 +1374,7 @@ Public Class frmMain
 
         txtstr = String.Format(lblBarCodeStatus.Tag.ToString, If(cntd, "Connected", "Disconnected"))
         lblBarCodeStatus.Text = txtstr
-        lblBarCodeStatus.ForeColor = If(cntd, Color.Black, Color.Black)
+        lblBarCodeStatus.ForeColor = Color.Black
         lblBarCodeStatus.BackColor = If(cntd, Color.LimeGreen, Color.Red)
 
     End Sub
@@ -1543,15 +1541,11 @@ Public Class frmMain
             Str = BarcodeDat.BarcodeData.Trim
         End If
 
-        If Str = "" Then
-            Dim st As String = txtJobNbr.Text
-        Else
+        If Str <> "" Then
             txtJobNbr.Text = Str
         End If
 
         Try
-            Dim m_Components1 As New ComponentMstr2ListResponse
-
             m_components2Response = New ComponentMstr2ListResponse
             m_components2Response.ComponentList2 = New List(Of ComponentMstr2)
 
@@ -1645,7 +1639,7 @@ Public Class frmMain
                 ' inches go to the encoding separately as _componentDesc.Width.
                 Dim _cabinetWidInInchx32 As UInt16 = (_CabinetWid * 32)
 
-                Dim _JobNbr As String = _componentDesc.JobNbr.ToString
+                Dim _JobNbr As String = _componentDesc.JobNbr
                 Dim ioIndex As Integer = _JobNbr.IndexOf("-"c)
                 Dim lenofStr As Integer = _JobNbr.Length
                 ' JobNbr must hold a "-" with a number before it. For example, "1234-C2" gives
