@@ -25,7 +25,7 @@ Public Class frmMain
     Private m_scnr As Object
     Private m_LoginID As String
     Private m_SN As String
-    Private m_lastReadRFIDPower As MXeControl.CtrlState
+    Private m_lastRFIDState As MXeControl.CtrlState
     Private m_isOrderNbrLookUp As Boolean
     Private ReadFromRfidEncoding As System.Text.Encoding
     Private m_lastECChangeTime As Date
@@ -800,7 +800,7 @@ Public Class frmMain
                 Me.BeginInvoke(New MXeControl.StatusChangeDelegate(AddressOf RFIDReaderControl_StatusChange), c, state)
 
             Else
-                m_lastReadRFIDPower = state
+                m_lastRFIDState = state
 
                 lblRFIDState.Text = String.Format(lblRFIDState.Tag.ToString, state.ToString)
 
@@ -1387,31 +1387,31 @@ Public Class frmMain
     ''' Keeps the last 6 characters or left-pads with zeros to 6. For example, "1234567" gives
     ''' "234567" and "42" gives "000042". A Nothing input throws, and Nothing is returned.
     ''' </summary>
-    Private Function padifnecessary(in4digit As String) As String
-        Dim Str4Digit As String = String.Empty
+    Private Function padifnecessary(in6digit As String) As String
+        Dim Str6Digit As String = String.Empty
         Dim tempIndex As Integer = 0
 
         Try
-            Dim str4digitLen As Integer = in4digit.Length
-            If str4digitLen > 6 Then
-                tempIndex = str4digitLen - 6
+            Dim str6digitLen As Integer = in6digit.Length
+            If str6digitLen > 6 Then
+                tempIndex = str6digitLen - 6
             Else
                 tempIndex = 0
             End If
-            If str4digitLen > 6 Then
-                Str4Digit = in4digit.Substring(tempIndex)
-            ElseIf str4digitLen < 6 Then
-                Str4Digit = in4digit.PadLeft(6, "0"c)
+            If str6digitLen > 6 Then
+                Str6Digit = in6digit.Substring(tempIndex)
+            ElseIf str6digitLen < 6 Then
+                Str6Digit = in6digit.PadLeft(6, "0"c)
 
             Else
-                Str4Digit = in4digit
+                Str6Digit = in6digit
             End If
 
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Error, "{0}", tempIndex.ToString)
-            Str4Digit = in4digit
+            Str6Digit = in6digit
         End Try
-        Return Str4Digit
+        Return Str6Digit
 
     End Function
     Private Sub btnMenu_Click(sender As Object, e As EventArgs) Handles btnMenu.Click
@@ -1645,7 +1645,7 @@ Public Class frmMain
                 ' JobNbr must hold a "-" with a number before it. For example, "1234-C2" gives
                 ' order 1234 and JobID "C2". Without a dash IndexOf returns -1, Substring throws,
                 ' and the Catch below shows "Unable to write".
-                Dim _jobOrderint1 As Integer = _JobNbr.Substring(0, ioIndex)
+                Dim _jobOrderInt As Integer = _JobNbr.Substring(0, ioIndex)
                 Dim JobID As String = _JobNbr.Substring(ioIndex + 1, (lenofStr - (ioIndex + 1)))
                 Dim JobIDStr As String = ""
                 Dim _JobIDInt As Integer = 0 'Like 2
@@ -1683,7 +1683,7 @@ Public Class frmMain
                 ' verification read must match it exactly, and Reverify reuses it, so a tag is
                 ' only verified against the row that was selected when Write was pressed.
                 m_Encoding = New DorreLio128(TagStructure.DorreLio128.FilterValues.FilterAll, _cabinDsc, _componentDesc.ColorCode, _componentDesc.Style, _componentDesc.Height,
-                                                     _cabinetHtInInchx32, _componentDesc.Width, _cabinetWidInInchx32, _jobOrderint1, JobIDStr, _JobIDInt, _AssemblyID, strassemblyID,
+                                                     _cabinetHtInInchx32, _componentDesc.Width, _cabinetWidInInchx32, _jobOrderInt, JobIDStr, _JobIDInt, _AssemblyID, strassemblyID,
                                                      _componentDesc.Component)
 
                 ' StartReadTag picks its timeout from m_RunMode, which here still holds the mode
