@@ -1,7 +1,7 @@
 Imports DrabeVia.DorreLio.TagInit
 Imports DrabeVia.DorreLio.TagStructure
 
-''' <summary>TagInit's jobs, run through its main form as a user runs them.</summary>
+''' <summary>What an operator does at the station, run through TagInit's main form as a user does it.</summary>
 Public Class StationJobTests
     Implements IClassFixture(Of StationFixture)
 
